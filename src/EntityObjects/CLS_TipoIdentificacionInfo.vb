@@ -1,0 +1,57 @@
+Namespace EntityObjects
+''' <summary>
+''' Identification type catalog entry: an Integer Id, a String Clave and a Descripcion, stored
+''' without checks. String members read Nothing until set.
+''' </summary>
+Public Class CLS_TipoIdentificacionInfo
+
+#Region " Miembros "
+
+    Dim m_id As Integer
+
+    Public Property Id()As Integer
+        Get
+            Return Me.m_id
+        End Get
+        Set(ByVal Value  As Integer)
+            Me.m_id = Value
+        End Set
+    End Property
+    Dim m_Clave As String
+
+    Public Property Clave()As String
+        Get
+            Return Me.m_Clave
+        End Get
+        Set(ByVal Value  As String)
+            Me.m_Clave = Value
+        End Set
+    End Property
+    Dim m_Descripcion As String
+
+    Public Property Descripcion()As String
+        Get
+            Return Me.m_Descripcion
+        End Get
+        Set(ByVal Value  As String)
+            Me.m_Descripcion = Value
+        End Set
+    End Property
+
+ 
+#End Region
+
+    ''' <summary>
+    ''' Contiene los nombres de las propiedades de la clase
+    ''' </summary>
+    Public Class FieldNames
+        ''' <summary>
+        ''' Id maps to column NUM_DOC, as in the other catalogs.
+        ''' </summary>
+        Public Const Id As String = "NUM_DOC"
+        Public Const Clave As String = "Clave"
+        Public Const Descripcion As String = "Descripcion"
+    End Class
+
+End Class
+End Namespace
