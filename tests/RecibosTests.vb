@@ -18,6 +18,14 @@ Public Class RecibosTests
         Dim total = campos.Single(Function(c) c.FieldName = "TotalAPagar")
         Assert.Equal("I+J-F-V-W", total.Formula)
         Assert.Equal(4, total.CalculationOrder)
+        ' Each letter that a line's formula reads is a line field's, entered or computed before it.
+        Dim detalle = campos.Where(Function(c) c.SectionType = "D"c).ToList()
+        For Each campo In detalle.Where(Function(c) Not String.IsNullOrEmpty(c.Formula))
+            For Each letra As String In campo.Formula.Split("()*/+-0123456789".ToCharArray(), StringSplitOptions.RemoveEmptyEntries)
+                Assert.True(detalle.Any(Function(c) c.Letter = letra AndAlso (String.IsNullOrEmpty(c.Formula) OrElse c.CalculationOrder < campo.CalculationOrder)),
+                            String.Format("{0} lee {1}", campo.FieldName, letra))
+            Next
+        Next
     End Sub
 
     <Fact>

@@ -1173,7 +1173,7 @@ Namespace BusinessLayer
                 .Coord_X = 881
                 .Coord_Y = 351
                 .Description = "Importe IEPS:"
-                .FieldName = "IepsPorcentaje"
+                .FieldName = "IepsImporte"
                 .FieldType = "NUMERO"
                 .Hide = Convert.ToBoolean(True)
                 .Length = 200
@@ -2201,7 +2201,7 @@ Namespace BusinessLayer
                 .FieldType = "NUMERO"
                 .Hide = Convert.ToBoolean(True)
                 .Length = 1000
-                .Letter = "Q"
+                .Letter = "R"
                 .Read_Only = False
                 .SectionType = "D"c
                 .TabIndex = 1040
@@ -2300,9 +2300,9 @@ Namespace BusinessLayer
                 .SectionType = "D"c
                 .TabIndex = 1065
                 .Width = 400
-                .Formula = "(B*C)+S"
+                .Formula = "B*C"
                 .CalculationOrder = 1
-                ' Marked as totalizable, with a formula over B, C and S.
+                ' Marked as totalizable, with a formula over B and C.
                 .isTotalizable = True
             End With
             TemplateFields.Add(TemplateField)
@@ -2392,7 +2392,7 @@ Namespace BusinessLayer
                 .Coord_X = 0
                 .Coord_Y = 0
                 .Description = "Imprimir en factura"
-                .FieldName = "ExcluirDelCFD"
+                .FieldName = "ImprimirEnFactura"
                 .FieldType = "NUMERO"
                 .Hide = Convert.ToBoolean(True)
                 .Length = 1000
@@ -2444,7 +2444,7 @@ Namespace BusinessLayer
                 .Coord_X = 0
                 .Coord_Y = 0
                 .Description = "Aduana"
-                .FieldName = "FhaPedimento"
+                .FieldName = "Aduana"
                 .FieldType = "TEXTO"
                 .Hide = Convert.ToBoolean(True)
                 .Length = 1000

@@ -52,13 +52,13 @@ Public Class CLS_Tipos_CambiosInfo
             Me.m_F_Cambio = Value
         End Set
     End Property
-    Dim m_Cotizacion As Integer
+    Dim m_Cotizacion As Double
 
-    Public Property Cotizacion()As Integer
+    Public Property Cotizacion()As Double
         Get
             Return Me.m_Cotizacion
         End Get
-        Set(ByVal Value  As Integer)
+        Set(ByVal Value  As Double)
             Me.m_Cotizacion = Value
         End Set
     End Property

@@ -28,7 +28,7 @@ Public Class CLS_Tipos_CobrosInfo
     End Property
     Dim m_Descripcion As String
 
-    Public Property Clave_Moneda()As String
+    Public Property Descripcion()As String
         Get
             Return Me.m_Descripcion
         End Get
