@@ -33,11 +33,7 @@ Namespace EntityObjects
             End Set
         End Property
 
-        ''' <summary>
-        ''' The property for the Descripcion column is named Descripcioj, so mapping must use
-        ''' FieldNames.Descripcion.
-        ''' </summary>
-        Public Property Descripcioj() As String
+        Public Property Descripcion() As String
             Get
                 Return Me.m_Descripcion
             End Get

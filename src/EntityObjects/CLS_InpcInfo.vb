@@ -42,11 +42,7 @@ Public Class CLS_INPCInfo
         End Set
     End Property
 
-    ''' <summary>
-    ''' Clave_Moneda reads and writes m_Descripcion, so it is the value stored under
-    ''' FieldNames.Descripcion.
-    ''' </summary>
-    Public Property Clave_Moneda() As String
+    Public Property Descripcion() As String
         Get
             Return Me.m_Descripcion
         End Get
