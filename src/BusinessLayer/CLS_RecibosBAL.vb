@@ -119,7 +119,7 @@ Namespace BusinessLayer
                 .Description = "Expedido en"
                 .FieldName = "ExpedidoEn"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -142,7 +142,7 @@ Namespace BusinessLayer
                 .Description = "Calle"
                 .FieldName = "ExpCalle"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 80
                 .Letter = ""
                 .Read_Only = False
@@ -161,7 +161,7 @@ Namespace BusinessLayer
                 .Description = "NoExteror"
                 .FieldName = "ExpNoExterior"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 30
                 .Letter = ""
                 .Read_Only = False
@@ -179,7 +179,7 @@ Namespace BusinessLayer
                 .Description = "NoInterior"
                 .FieldName = "ExpNoInterior"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 30
                 .Letter = ""
                 .Read_Only = False
@@ -197,7 +197,7 @@ Namespace BusinessLayer
                 .Description = "Referencia"
                 .FieldName = "ExpReferencia"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -215,7 +215,7 @@ Namespace BusinessLayer
                 .Description = "Colonia"
                 .FieldName = "ExpColonia"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 80
                 .Letter = ""
                 .Read_Only = False
@@ -233,7 +233,7 @@ Namespace BusinessLayer
                 .Description = "Localidad"
                 .FieldName = "ExpLocalidad"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -251,7 +251,7 @@ Namespace BusinessLayer
                 .Description = "Municipio"
                 .FieldName = "ExpMunicipio"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -269,7 +269,7 @@ Namespace BusinessLayer
                 .Description = "Estado"
                 .FieldName = "ExpEstado"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -287,7 +287,7 @@ Namespace BusinessLayer
                 .Description = "Pais"
                 .FieldName = "ExpPais"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -305,7 +305,7 @@ Namespace BusinessLayer
                 .Description = "CodigoPostal"
                 .FieldName = "ExpCodigoPostal"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 10
                 .Letter = ""
                 .Read_Only = False
@@ -323,7 +323,7 @@ Namespace BusinessLayer
                 .Description = "RFC"
                 .FieldName = "RFC"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 20
                 .Letter = ""
                 .Read_Only = False
@@ -340,7 +340,7 @@ Namespace BusinessLayer
                 .Description = "Clave Cliente"
                 .FieldName = "ClaveCliente"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -358,7 +358,7 @@ Namespace BusinessLayer
                 .Description = "Nombre Comercial"
                 .FieldName = "NombreComercial"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 .Letter = ""
                 .Read_Only = False
@@ -376,7 +376,7 @@ Namespace BusinessLayer
                 .Description = "Razón Social"
                 .FieldName = "RazonSocial"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 .Letter = ""
                 .Read_Only = False
@@ -394,7 +394,7 @@ Namespace BusinessLayer
                 .Description = "Calle"
                 .FieldName = "Calle"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 100
                 .Letter = ""
                 .Read_Only = False
@@ -412,7 +412,7 @@ Namespace BusinessLayer
                 .Description = "No. Exterior"
                 .FieldName = "NoExterior"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 30
                 .Letter = ""
                 .Read_Only = False
@@ -430,7 +430,7 @@ Namespace BusinessLayer
                 .Description = "No. Interior"
                 .FieldName = "NoInterior"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 30
                 .Letter = ""
                 .Read_Only = False
@@ -448,7 +448,7 @@ Namespace BusinessLayer
                 .Description = "Referencia"
                 .FieldName = "Referencia"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -466,7 +466,7 @@ Namespace BusinessLayer
                 .Description = "Colonia"
                 .FieldName = "Colonia"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 80
                 .Letter = ""
                 .Read_Only = False
@@ -483,7 +483,7 @@ Namespace BusinessLayer
                 .Description = "Localidad"
                 .FieldName = "Localidad"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -501,7 +501,7 @@ Namespace BusinessLayer
                 .Description = "Municipio"
                 .FieldName = "Municipio"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -519,7 +519,7 @@ Namespace BusinessLayer
                 .Description = "Estado"
                 .FieldName = "Estado"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -537,7 +537,7 @@ Namespace BusinessLayer
                 .Description = "País"
                 .FieldName = "Pais"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 60
                 .Letter = ""
                 .Read_Only = False
@@ -554,7 +554,7 @@ Namespace BusinessLayer
                 .Description = "Código Postal"
                 .FieldName = "CodigoPostal"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 10
                 .Letter = ""
                 .Read_Only = False
@@ -572,7 +572,7 @@ Namespace BusinessLayer
                 .Description = "Email"
                 .FieldName = "Email"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -589,7 +589,7 @@ Namespace BusinessLayer
                 .Description = "Forma de Pago"
                 .FieldName = "FormaDePago"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 ' The default text is shown ready for the user, who can still change it because
@@ -610,7 +610,7 @@ Namespace BusinessLayer
                 .Description = "Condiciones de Pago"
                 .FieldName = "CondicionesPago"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -627,7 +627,7 @@ Namespace BusinessLayer
                 .Description = "Método de Pago"
                 .FieldName = "MetodoDePago"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -649,7 +649,7 @@ Namespace BusinessLayer
                 .Description = "FolioSerie"
                 .FieldName = "FolioSerie"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -666,7 +666,7 @@ Namespace BusinessLayer
                 .Description = "FolioNumber"
                 .FieldName = "FolioNumber"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -684,7 +684,7 @@ Namespace BusinessLayer
                 .Description = "InvoiceDate"
                 .FieldName = "InvoiceDate"
                 .FieldType = "FECHA"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 ' A date field with Length 0. Text length does not apply to it.
                 .Length = 0
                 .Letter = ""
@@ -703,7 +703,7 @@ Namespace BusinessLayer
                 .Description = "Moneda"
                 .FieldName = "Moneda"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 30
                 .Letter = ""
                 .Read_Only = False
@@ -723,7 +723,7 @@ Namespace BusinessLayer
                 .Description = "Tipo de Cambio"
                 .FieldName = "Paridad"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 30
                 .Letter = "X"
                 .Read_Only = False
@@ -743,7 +743,7 @@ Namespace BusinessLayer
                 .Description = "No. de Control"
                 .FieldName = "NoControl"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -761,7 +761,7 @@ Namespace BusinessLayer
                 .Description = "No. de Orden"
                 .FieldName = "NoDeOrden"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -779,7 +779,7 @@ Namespace BusinessLayer
                 .Description = "No. de Remision"
                 .FieldName = "NoRemision"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -797,7 +797,7 @@ Namespace BusinessLayer
                 .Description = "Motivo de Descuento"
                 .FieldName = "MotivoDescuento"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -815,7 +815,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [1]:"
                 .FieldName = "Observaciones"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -833,7 +833,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [2]:"
                 .FieldName = "Observaciones2"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -851,7 +851,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [3]:"
                 .FieldName = "Observaciones3"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -869,7 +869,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [4]:"
                 .FieldName = "Observaciones4"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -887,7 +887,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [5]:"
                 .FieldName = "Observaciones5"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -905,7 +905,7 @@ Namespace BusinessLayer
                 .Description = "[%] de Descuento"
                 .FieldName = "deDescuento"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 ' Letter E is the name the Descuento formula uses for this percentage.
                 .Letter = "E"
@@ -929,7 +929,7 @@ Namespace BusinessLayer
                 .Description = "Descuento"
                 .FieldName = "Descuento"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 .Letter = "F"
                 ' Read-only because the value is the result of the formula, not user input.
@@ -957,7 +957,7 @@ Namespace BusinessLayer
                 .Description = "Total a Pagar"
                 .FieldName = "TotalAPagar"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 .Letter = "G"
                 ' Read-only because the value is the result of the formula over I, J, F, V and W.
@@ -985,7 +985,7 @@ Namespace BusinessLayer
                 .Description = "IVA Trasladado"
                 .FieldName = "numIVA"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 ' Letter H is the rate that the IvaCalculado formula divides by 100. Keep it in
                 ' step with that formula.
@@ -1012,7 +1012,7 @@ Namespace BusinessLayer
                 .Description = "TOTAL Importe"
                 .FieldName = "TOT_Importe"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "I"
                 ' The field is read-only and hidden, so the user neither sees nor types the base
@@ -1034,7 +1034,7 @@ Namespace BusinessLayer
                 .Description = "IVA Calculado"
                 .FieldName = "IvaCalculado"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 200
                 .Letter = "J"
                 ' Read-only because the value is the result of the formula over I, F and H.
@@ -1062,7 +1062,7 @@ Namespace BusinessLayer
                 .Description = "Gravable [0]:"
                 .FieldName = "Gravable0"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "K"
                 .Read_Only = True
@@ -1080,7 +1080,7 @@ Namespace BusinessLayer
                 .Description = "Gravable [11%]:"
                 .FieldName = "Gravable10"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "L"
                 .Read_Only = True
@@ -1099,7 +1099,7 @@ Namespace BusinessLayer
                 .Description = "Gravable [16%]:"
                 .FieldName = "Gravable15"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "M"
                 .Read_Only = True
@@ -1118,7 +1118,7 @@ Namespace BusinessLayer
                 .Description = "IVA [11%]:"
                 .FieldName = "Iva10"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "N"
                 .Read_Only = True
@@ -1137,7 +1137,7 @@ Namespace BusinessLayer
                 .Description = "IVA [16%]:"
                 .FieldName = "Iva15"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "O"
                 .Read_Only = True
@@ -1156,7 +1156,7 @@ Namespace BusinessLayer
                 .Description = "Porcentaje IEPS:"
                 .FieldName = "IepsPorcentaje"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "AF"
                 .Read_Only = False
@@ -1175,7 +1175,7 @@ Namespace BusinessLayer
                 .Description = "Importe IEPS:"
                 .FieldName = "IepsImporte"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "AG"
                 .Read_Only = False
@@ -1194,7 +1194,7 @@ Namespace BusinessLayer
                 .Description = "IVA Retenido:"
                 .FieldName = "RetencionIVA"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 ' Letter V is subtracted in the TotalAPagar formula. A new letter here needs the
                 ' same change in that formula.
@@ -1217,7 +1217,7 @@ Namespace BusinessLayer
                 .Description = "ISR Retenido:"
                 .FieldName = "RetencionISR"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 ' Letter W is also subtracted in the TotalAPagar formula. Keep the two in step.
                 .Letter = "W"
@@ -1238,7 +1238,7 @@ Namespace BusinessLayer
                 .Description = "Porcentaje ISH:"
                 .FieldName = "ISHPorciento"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "Y"
                 .Read_Only = False
@@ -1256,7 +1256,7 @@ Namespace BusinessLayer
                 .Description = "Importe ISH:"
                 .FieldName = "ISHImporte"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 200
                 .Letter = "Z"
                 .Read_Only = False
@@ -1275,7 +1275,7 @@ Namespace BusinessLayer
                 .Description = "Entregar [Clave]:"
                 .FieldName = "EntregarAClave"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 100
                 .Letter = ""
                 .Read_Only = False
@@ -1293,7 +1293,7 @@ Namespace BusinessLayer
                 .Description = "Entregar [Nombre]:"
                 .FieldName = "EntregarANombre"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = ""
                 .Read_Only = False
@@ -1310,7 +1310,7 @@ Namespace BusinessLayer
                 .Description = "Entregar [R.Social]:"
                 .FieldName = "EntregarARazonSocial"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1327,7 +1327,7 @@ Namespace BusinessLayer
                 .Description = "Entregar [Dir]:"
                 .FieldName = "EntregarAColonia"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1344,7 +1344,7 @@ Namespace BusinessLayer
                 .Description = "Entregar [Estado]:"
                 .FieldName = "EntregarAEstado"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1365,7 +1365,7 @@ Namespace BusinessLayer
                 .Description = "Total IVA Detalle"
                 .FieldName = "TOT_CantIVADet"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "T"
                 .Read_Only = False
@@ -1385,7 +1385,7 @@ Namespace BusinessLayer
                 .Description = "Total Desto Detalle"
                 .FieldName = "TOT_CantDstoDet"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "U"
                 .Read_Only = False
@@ -1407,7 +1407,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [1]:"
                 .FieldName = "ExtraNumerico1"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "BA"
                 .Read_Only = False
@@ -1426,7 +1426,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [2]:"
                 .FieldName = "ExtraNumerico2"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "BB"
                 .Read_Only = False
@@ -1444,7 +1444,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [3]:"
                 .FieldName = "ExtraNumerico3"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "BC"
                 .Read_Only = False
@@ -1462,7 +1462,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [4]:"
                 .FieldName = "ExtraNumerico4"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "BD"
                 .Read_Only = False
@@ -1480,7 +1480,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [5]:"
                 .FieldName = "ExtraNumerico5"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "BE"
                 .Read_Only = False
@@ -1499,7 +1499,7 @@ Namespace BusinessLayer
                 .Description = "CFD [BookId]:"
                 .FieldName = "ComprobanteBookId"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "AD"
                 .Read_Only = False
@@ -1517,7 +1517,7 @@ Namespace BusinessLayer
                 .Description = "CFD [Id]"
                 .FieldName = "ComprobanteId"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 250
                 .Letter = "AE"
                 .Read_Only = False
@@ -1535,7 +1535,7 @@ Namespace BusinessLayer
                 .Description = "UUID"
                 .FieldName = "UUID"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1553,7 +1553,7 @@ Namespace BusinessLayer
                 .Description = "Fecha Timbrado"
                 .FieldName = "FechaTimbrado"
                 .FieldType = "FECHA"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1571,7 +1571,7 @@ Namespace BusinessLayer
                 .Description = "IsPaid"
                 .FieldName = "IsPaid"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = "AC"
                 .Read_Only = False
@@ -1589,7 +1589,7 @@ Namespace BusinessLayer
                 .Description = "IsCancelled"
                 .FieldName = "IsCancelled"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = "AP"
                 .Read_Only = False
@@ -1608,7 +1608,7 @@ Namespace BusinessLayer
                 .Description = "CancelledOn"
                 .FieldName = "CancelledOn"
                 .FieldType = "FECHA"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1625,7 +1625,7 @@ Namespace BusinessLayer
                 .Description = "Folio Fiscal Original"
                 .FieldName = "FolioFiscalOrig"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1642,7 +1642,7 @@ Namespace BusinessLayer
                 .Description = "Serie Fiscal Original"
                 .FieldName = "SerieFolioFiscalOrig"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1659,7 +1659,7 @@ Namespace BusinessLayer
                 .Description = "Fecha Fiscal Original"
                 .FieldName = "FechaFolioFiscalOrig"
                 .FieldType = "FECHA"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1676,7 +1676,7 @@ Namespace BusinessLayer
                 .Description = "Monto Fiscal Original"
                 .FieldName = "MontoFolioFiscalOrig"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = "AO"
                 .Read_Only = False
@@ -1693,7 +1693,7 @@ Namespace BusinessLayer
                 .Description = "Numero Cuenta de Pago"
                 .FieldName = "NumCtaPago"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -1710,7 +1710,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [6]:"
                 .FieldName = "Observaciones6"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1727,7 +1727,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [7]:"
                 .FieldName = "Observaciones7"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1744,7 +1744,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [8]:"
                 .FieldName = "Observaciones8"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1760,7 +1760,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [9]:"
                 .FieldName = "Observaciones9"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1776,7 +1776,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones [10]:"
                 .FieldName = "Observaciones10"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1793,7 +1793,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [6]:"
                 .FieldName = "ExtraNumerico6"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "BF"
                 .Read_Only = False
@@ -1810,7 +1810,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [7]:"
                 .FieldName = "ExtraNumerico7"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "BG"
                 .Read_Only = False
@@ -1828,7 +1828,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [8]:"
                 .FieldName = "ExtraNumerico8"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "BH"
                 .Read_Only = False
@@ -1845,7 +1845,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [9]:"
                 .FieldName = "ExtraNumerico9"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "BI"
                 .Read_Only = False
@@ -1862,7 +1862,7 @@ Namespace BusinessLayer
                 .Description = "Extra Numerico [10]:"
                 .FieldName = "ExtraNumerico10"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "BJ"
                 .Read_Only = False
@@ -1879,7 +1879,7 @@ Namespace BusinessLayer
                 .Description = "IsCancelledOnSAT"
                 .FieldName = "IsCancelledonSAT"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AD"
                 .Read_Only = False
@@ -1896,7 +1896,7 @@ Namespace BusinessLayer
                 .Description = "cxcFolioPoliza"
                 .FieldName = "cxcFolioPoliza"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AF"
                 .Read_Only = False
@@ -1913,7 +1913,7 @@ Namespace BusinessLayer
                 .Description = "cxcFolioPolizaCanc"
                 .FieldName = "cxcFolioPolizaCanc"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AG"
                 .Read_Only = False
@@ -1931,7 +1931,7 @@ Namespace BusinessLayer
                 .Description = "StatusSemaforo:"
                 .FieldName = "StatusSemaforo"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -1948,7 +1948,7 @@ Namespace BusinessLayer
                 .Description = "Clave inmobiliaria:"
                 .FieldName = "K_Inmobiliaria"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CA"
                 .Read_Only = False
@@ -1966,7 +1966,7 @@ Namespace BusinessLayer
                 .Description = "Clave subinmueble:"
                 .FieldName = "K_SubInmueble"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CB"
                 .Read_Only = False
@@ -1983,7 +1983,7 @@ Namespace BusinessLayer
                 .Description = "Clave tipo contrato:"
                 .FieldName = "K_Tipo_Contrato"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CC"
                 .Read_Only = False
@@ -2000,7 +2000,7 @@ Namespace BusinessLayer
                 .Description = "Tipo IVA:"
                 .FieldName = "Tipo_IVA"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CD"
                 .Read_Only = False
@@ -2017,7 +2017,7 @@ Namespace BusinessLayer
                 .Description = "Clave inmueble:"
                 .FieldName = "K_Inmueble"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CE"
                 .Read_Only = False
@@ -2034,7 +2034,7 @@ Namespace BusinessLayer
                 .Description = "Clavepago:"
                 .FieldName = "K_Pago"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CF"
                 .Read_Only = False
@@ -2051,7 +2051,7 @@ Namespace BusinessLayer
                 .Description = "Fecha Cancelacion:"
                 .FieldName = "FechaCancelacio"
                 .FieldType = "FECHA"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -2074,7 +2074,7 @@ Namespace BusinessLayer
                 ' ClaveProducto is the only field in this template with type "CLAVE".
                 ' convertirALista rejects any detail row where it is blank.
                 .FieldType = "CLAVE"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -2093,7 +2093,7 @@ Namespace BusinessLayer
                 .Description = "Medida"
                 .FieldName = "Medida"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -2110,7 +2110,7 @@ Namespace BusinessLayer
                 .Description = "Codigo"
                 .FieldName = "Codigo"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 50
                 .Letter = ""
                 .Read_Only = False
@@ -2127,7 +2127,7 @@ Namespace BusinessLayer
                 .Description = "Descripción"
                 .FieldName = "Descripcion"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = ""
                 .Read_Only = False
@@ -2144,7 +2144,7 @@ Namespace BusinessLayer
                 .Description = "Cantidad"
                 .FieldName = "Cantidad"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 1000
                 ' Letter B is the quantity read by the CantDstoDet, CantidadIVACalculado and
                 ' Importe formulas. Renaming it breaks all three.
@@ -2163,7 +2163,7 @@ Namespace BusinessLayer
                 .Description = "Valor Unitario"
                 .FieldName = "ValorUnitario"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 1000
                 ' Letter C is the unit value multiplied by B in the same detail formulas.
                 .Letter = "C"
@@ -2181,7 +2181,7 @@ Namespace BusinessLayer
                 .Description = "Porc. Desto"
                 .FieldName = "PorcentajeDescuento"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "Q"
                 .Read_Only = False
@@ -2199,7 +2199,7 @@ Namespace BusinessLayer
                 .Description = "Cant. Desto."
                 .FieldName = "CantDstoDet"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "R"
                 .Read_Only = False
@@ -2218,7 +2218,7 @@ Namespace BusinessLayer
                 .Description = "IVA"
                 .FieldName = "IVA"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "P"
                 .Read_Only = False
@@ -2237,7 +2237,7 @@ Namespace BusinessLayer
                 .Description = "Cant. IVA."
                 .FieldName = "CantidadIVACalculado"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "S"
                 .Read_Only = False
@@ -2257,7 +2257,7 @@ Namespace BusinessLayer
                 .Description = "Ieps Porcentaje"
                 .FieldName = "IepsPorcentaje"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "AM"
                 .Read_Only = False
@@ -2275,7 +2275,7 @@ Namespace BusinessLayer
                 .Description = "Ieps Importe"
                 .FieldName = "IepsImporte"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "AN"
                 .Read_Only = False
@@ -2293,7 +2293,7 @@ Namespace BusinessLayer
                 .Description = "Importe"
                 .FieldName = "Importe"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(False)
+                .Hide = False
                 .Length = 1000
                 .Letter = "D"
                 .Read_Only = False
@@ -2314,14 +2314,14 @@ Namespace BusinessLayer
                 .Description = "Cant. IVA."
                 .FieldName = "CantidadIVACalculado"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "P"
                 .Read_Only = False
                 .SectionType = "D"c
                 .TabIndex = 1070
                 .Width = 400
-                .isTotalizable = Convert.ToBoolean(False)
+                .isTotalizable = False
             End With
             TemplateFields.Add(TemplateField)
 
@@ -2333,7 +2333,7 @@ Namespace BusinessLayer
                 .Description = "Cant. IVA."
                 .FieldName = "IVA"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "S"
                 .Read_Only = False
@@ -2358,7 +2358,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones"
                 .FieldName = "ObservacionesDET"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = ""
                 .Read_Only = False
@@ -2375,7 +2375,7 @@ Namespace BusinessLayer
                 .Description = "Excluir del CFD"
                 .FieldName = "ExcluirDelCFD"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "AA"
                 .Read_Only = False
@@ -2394,7 +2394,7 @@ Namespace BusinessLayer
                 .Description = "Imprimir en factura"
                 .FieldName = "ImprimirEnFactura"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = "AB"
                 .Read_Only = False
@@ -2412,7 +2412,7 @@ Namespace BusinessLayer
                 .Description = "Pedimento"
                 .FieldName = "Pedimento"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = ""
                 .Read_Only = False
@@ -2429,7 +2429,7 @@ Namespace BusinessLayer
                 .Description = "FhaPedimento"
                 .FieldName = "FhaPedimento"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = ""
                 .Read_Only = False
@@ -2446,7 +2446,7 @@ Namespace BusinessLayer
                 .Description = "Aduana"
                 .FieldName = "Aduana"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = ""
                 .Read_Only = False
@@ -2463,7 +2463,7 @@ Namespace BusinessLayer
                 .Description = "DescripcionLarga"
                 .FieldName = "DescripcionLarga"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 1000
                 .Letter = ""
                 .Read_Only = False
@@ -2484,7 +2484,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 2"
                 .FieldName = "ObservacionesDET2"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2502,7 +2502,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 3"
                 .FieldName = "ObservacionesDET3"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2520,7 +2520,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 4"
                 .FieldName = "ObservacionesDET4"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2537,7 +2537,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 5"
                 .FieldName = "ObservacionesDET5"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2554,7 +2554,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 6"
                 .FieldName = "ObservacionesDET6"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2571,7 +2571,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 7"
                 .FieldName = "ObservacionesDET7"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2588,7 +2588,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 8"
                 .FieldName = "ObservacionesDET8"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2605,7 +2605,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 9"
                 .FieldName = "ObservacionesDET9"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2622,7 +2622,7 @@ Namespace BusinessLayer
                 .Description = "Observaciones 10"
                 .FieldName = "ObservacionesDET10"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2640,7 +2640,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico1"
                 .FieldName = "ExtraNumericoDET1"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AH"
                 .Read_Only = False
@@ -2657,7 +2657,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico2"
                 .FieldName = "ExtraNumericoDET2"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AI"
                 .Read_Only = False
@@ -2674,7 +2674,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico3"
                 .FieldName = "ExtraNumericoDET3"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AJ"
                 .Read_Only = False
@@ -2691,7 +2691,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico4"
                 .FieldName = "ExtraNumericoDET4"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AK"
                 .Read_Only = False
@@ -2708,7 +2708,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico5"
                 .FieldName = "ExtraNumericoDET5"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AL"
                 .Read_Only = False
@@ -2725,7 +2725,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico6"
                 .FieldName = "ExtraNumericoDET6"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AM"
                 .Read_Only = False
@@ -2742,7 +2742,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico7"
                 .FieldName = "ExtraNumericoDET7"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AN"
                 .Read_Only = False
@@ -2759,7 +2759,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico8"
                 .FieldName = "ExtraNumericoDET8"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AO"
                 .Read_Only = False
@@ -2776,7 +2776,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico9"
                 .FieldName = "ExtraNumericoDET9"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AP"
                 .Read_Only = False
@@ -2793,7 +2793,7 @@ Namespace BusinessLayer
                 .Description = "ExtraNumerico10"
                 .FieldName = "ExtraNumericoDET10"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "AQ"
                 .Read_Only = False
@@ -2810,7 +2810,7 @@ Namespace BusinessLayer
                 .Description = "Cuenta Predial"
                 .FieldName = "CuentaPredial"
                 .FieldType = "TEXTO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = ""
                 .Read_Only = False
@@ -2826,7 +2826,7 @@ Namespace BusinessLayer
                 .Description = "Renta"
                 .FieldName = "Renta"
                 .FieldType = "NUMERO"
-                .Hide = Convert.ToBoolean(True)
+                .Hide = True
                 .Length = 500
                 .Letter = "CA"
                 .Read_Only = False
