@@ -49,8 +49,7 @@ Namespace BusinessLayer
             Dim BookStructure As CLS_BookStructure = Nothing
             Dim oBookInfo As CLS_BookInfo
             Dim oTemplates As CLS_Template
-            Dim WS_Name As String
-            Dim oException As Exception
+            Dim message As String
 
             Try
                 oBookInfo = New CLS_BookInfo
@@ -78,14 +77,13 @@ Namespace BusinessLayer
                                                       oTemplates)
 
             Catch ex As Exception
-                oException = ex
                 ' Puts the method name in front of the original message. The original exception is
                 ' kept as InnerException, so its type and stack trace are still available to
                 ' whoever catches this.
-                WS_Name = String.Format("GetBookStructure: {0}", ex.Message)
+                message = String.Format("GetBookStructure: {0}", ex.Message)
                 ' Every failure reaches the caller as a plain Exception, whatever the original
                 ' type was.
-                Throw New Exception(WS_Name, oException)
+                Throw New Exception(message, ex)
             End Try
 
 
@@ -2860,9 +2858,8 @@ Namespace BusinessLayer
         ''' </summary>
         Public Function convertirALista(ByVal dtRecibos As DataTable) As List(Of CLS_RecibosInfo)
             Dim recibosList As New List(Of CLS_RecibosInfo)
-            ' The instance created here is replaced on the first pass of the loop. Each row gets
-            ' its own object, so list entries never share state.
-            Dim reciboInfo As New CLS_RecibosInfo()
+            ' Each row gets its own object, so list entries never share state.
+            Dim reciboInfo As CLS_RecibosInfo
 
             For Each dRow As DataRow In dtRecibos.Rows()
                 ' Trim makes a value of only spaces count as missing. A DBNull turns into an empty
@@ -2933,15 +2930,13 @@ Namespace BusinessLayer
         Public Function insertarFactura(ByVal recibosInfo As CLS_RecibosInfo, ByVal inmobiliariaInfo As CLS_InmobiliariaInfo) As Integer
             ' Uses the instance built in New. The Integer from the data layer is returned
             ' unchanged.
-            Dim result As Integer = Me.ReciboDAL.insertarFactura(recibosInfo, inmobiliariaInfo)
-            Return result
+            Return Me.ReciboDAL.insertarFactura(recibosInfo, inmobiliariaInfo)
         End Function
 
         Public Function InsertarPago(ByVal recibosInfo As CLS_RecibosInfo, ByVal PagoInfo As CLS_PagosInfo, ByVal InmobiliariaInfo As CLS_InmobiliariaInfo) As Integer
             ' Uses the instance built in New. The Integer from the data layer is returned
             ' unchanged.
-            Dim result As Integer = Me.ReciboDAL.InsertarPago(recibosInfo, PagoInfo, InmobiliariaInfo)
-            Return result
+            Return Me.ReciboDAL.InsertarPago(recibosInfo, PagoInfo, InmobiliariaInfo)
         End Function
         Public Function GetMetodoDePagoDelRecibo(ByVal recibosInfo As CLS_RecibosInfo) As Boolean
             ' A local with the field's name: the call goes through a new CLS_RecibosDAL instance,

@@ -22,9 +22,7 @@ Namespace DataLayer
                 Dim strSQL As New StringBuilder
                 strSQL.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, RazonSocial FROM {0} {1}", bookEmpresas.HeaderTableName, vbCrLf)
                 strSQL.AppendFormat("WHERE num_doc > 0 {0}", vbCrLf)
-                Dim dtEmpresas As DataTable = SqlHelper.ExecuteDatatable(strSQL.ToString, [GLOBAL].CONFIG.SystemConnectionString)
-
-                returnValue = dtEmpresas
+                returnValue = SqlHelper.ExecuteDatatable(strSQL.ToString, [GLOBAL].CONFIG.SystemConnectionString)
 
             Catch ex As Exception
                 Dim message As String = String.Format("CargaEmpresas: {0}", ex.Message)
@@ -36,15 +34,12 @@ Namespace DataLayer
         End Function
 
         ''' <summary>
-        ''' The new CLS_ClientInfo is discarded; the caller gets whatever GetClient returns.
+        ''' The caller gets whatever GetClient returns.
         ''' </summary>
         Public Function consultaEmpresa(ByVal ClienteId As Long) As CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo
 
             Dim empresas As New CoreFoundation.eBook.BusinessLayer.DefaultBooks.Client
-            Dim ClienteInfo As New CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_ClientInfo
-            ClienteInfo = empresas.GetClient(ClienteId)
-
-            Return ClienteInfo
+            Return empresas.GetClient(ClienteId)
         End Function
 
     End Class

@@ -29,9 +29,7 @@ Namespace DataLayer
                 ' Rows with num_doc of zero or less are left out.
                 Sql.AppendFormat("WHERE num_doc > 0 {0}", vbCrLf)
 
-                Dim dt As DataTable = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-
-                oData = dt
+                oData = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
             Catch ex As Exception
 

@@ -25,9 +25,7 @@ Namespace DataLayer
                 Sql.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, Descripcion, Clave_Inmobiliaria FROM {0} {1}", BookInfo.HeaderTableName, vbCrLf)
                 Sql.AppendFormat("WHERE num_doc > 0 {0}", vbCrLf)
 
-                Dim dt As DataTable = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-
-                oData = dt
+                oData = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
             Catch ex As Exception
 

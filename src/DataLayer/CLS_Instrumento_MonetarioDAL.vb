@@ -26,9 +26,7 @@ Namespace DataLayer
                 Sql.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, Descripcion, ClaveSAT FROM {0} {1}", BookInfo.HeaderTableName, vbCrLf)
                 Sql.AppendFormat("WHERE num_doc > 0 {0}", vbCrLf)
 
-                Dim dt As DataTable = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-
-                oData = dt
+                oData = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
             Catch ex As Exception
 
@@ -52,9 +50,7 @@ Namespace DataLayer
                 Sql.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, Descripcion, ClaveSAT FROM {0} {1}", BookInfo.HeaderTableName, vbCrLf)
                 Sql.AppendFormat("WHERE num_doc > 0 and PUE = 1 {0}", vbCrLf)
 
-                Dim dt As DataTable = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-
-                oData = dt
+                oData = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
             Catch ex As Exception
 
@@ -79,9 +75,7 @@ Namespace DataLayer
                 Sql.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, Descripcion, ClaveSAT FROM {0} {1}", BookInfo.HeaderTableName, vbCrLf)
                 Sql.AppendFormat("WHERE num_doc > 0 and PPD = 1 {0}", vbCrLf)
 
-                Dim dt As DataTable = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
-
-                oData = dt
+                oData = SqlHelper.ExecuteDatatable(Sql.ToString, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
 
             Catch ex As Exception
 

@@ -32,16 +32,15 @@ Namespace DataLayer
                 ' here.
                 For Each Detalle As CLS_PagosDetallesInfo In PagosInfo.Detalle
                     Dim DetalleMovimientos As New List(Of CoreFoundation.Common.DataLayer.CLS_FieldValues)
-                    Dim DetalleMovimientosInfo As CLS_PagosDetallesInfo = Detalle
 
 
                     ' These column names must match the detail table of the Pagos book.
-                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("K_Instrumento_Monetario", CStr(DetalleMovimientosInfo.K_Instrumento_Monetario), CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Numero))
-                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Monto", CStr(DetalleMovimientosInfo.Monto), CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Dinero))
-                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones1", DetalleMovimientosInfo.Observaciones1, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
-                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones2", DetalleMovimientosInfo.Observaciones2, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
-                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones3", DetalleMovimientosInfo.Observaciones3, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
-                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones4", DetalleMovimientosInfo.Observaciones4, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
+                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("K_Instrumento_Monetario", CStr(Detalle.K_Instrumento_Monetario), CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Numero))
+                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Monto", CStr(Detalle.Monto), CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Dinero))
+                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones1", Detalle.Observaciones1, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
+                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones2", Detalle.Observaciones2, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
+                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones3", Detalle.Observaciones3, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
+                    DetalleMovimientos.Add(New CoreFoundation.Common.DataLayer.CLS_FieldValues("Observaciones4", Detalle.Observaciones4, CoreFoundation.eBOOK.DataLayer.ModEnums.FieldType.Texto))
                     ListaDetallesMovimientos.Add(DetalleMovimientos)
                 Next
 

@@ -34,14 +34,12 @@ Namespace DataLayer
             Dim Retorno As Object = Nothing
             Try
                 Dim Book As CLS_BookInfo = New CLS_Book().GetBook(BookName)
-                Dim Datatable As DataTable
                 Dim SQL As New StringBuilder
                 ' NUM_DOC is cast to int in the query, so the returned column is an integer
                 ' whatever the table holds.
                 SQL.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, Descripcion, Clave_Inmobiliaria, OcupacionMultiple FROM {0} {1}", Book.HeaderTableName, vbNewLine)
                 SQL.AppendFormat("WHERE num_doc > 0 {0}", vbNewLine)
-                Datatable = SqlHelper.ExecuteDatatable(SQL.ToString, CONFIG.SystemConnectionString)
-                Retorno = Datatable
+                Retorno = SqlHelper.ExecuteDatatable(SQL.ToString, CONFIG.SystemConnectionString)
             Catch ex As Exception
                 Throw New Exception(String.Format("CargaSubInmuebles: {0}", ex.Message), ex)
             End Try

@@ -25,12 +25,10 @@ Namespace DataLayer
             Dim Retorno As DataTable = Nothing
             Try
                 Dim Book As CLS_BookInfo = New CLS_Book().GetBook(BookName)
-                Dim Datatable As DataTable
                 Dim SQL As New StringBuilder
                 SQL.AppendFormat("SELECT CONVERT(int, NUM_DOC) NUM_DOC, Uso FROM {0} {1}", Book.HeaderTableName, vbNewLine)
                 SQL.AppendFormat("WHERE num_doc > 0 {0}", vbNewLine)
-                Datatable = SqlHelper.ExecuteDatatable(SQL.ToString, CONFIG.SystemConnectionString)
-                Retorno = Datatable
+                Retorno = SqlHelper.ExecuteDatatable(SQL.ToString, CONFIG.SystemConnectionString)
             Catch ex As Exception
                 ' Any failure is rethrown with the method name prefixed and the original kept as
                 ' InnerException. This includes GetBook returning Nothing.

@@ -24,12 +24,10 @@ Namespace DataLayer
             Dim Retorno As Object = Nothing
             Try
                 Dim Book As CLS_BookInfo = New CLS_Book().GetBook(BookName)
-                Dim Datatable As DataTable
                 Dim SQL As New StringBuilder
                 SQL.AppendFormat("SELECT * FROM {0} {1}", Book.HeaderTableName, vbNewLine)
                 SQL.AppendFormat("WHERE num_doc > 0 {0}", vbNewLine)
-                Datatable = SqlHelper.ExecuteDatatable(SQL.ToString, CONFIG.SystemConnectionString)
-                Retorno = Datatable
+                Retorno = SqlHelper.ExecuteDatatable(SQL.ToString, CONFIG.SystemConnectionString)
             Catch ex As Exception
                 ' The method name is prefixed to the message and the original error is kept as
                 ' InnerException.
